@@ -491,9 +491,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub SerachRouteAll()
-        Dim setProgressValue As New SetProgressValueDelegate(AddressOf SetProgressValue)
-        Dim threadCompleted As New ThreadCompletedDelegate(AddressOf ThreadCompleted)
-        Dim threadCanceled As New ThreadCanceledDelegate(AddressOf ThreadCanceled)
+        Dim setProgressValue As New SetProgressValueDelegate(AddressOf Me.SetProgressValue)
+        Dim threadCompleted As New ThreadCompletedDelegate(AddressOf Me.ThreadCompleted)
+        Dim threadCanceled As New ThreadCanceledDelegate(AddressOf Me.ThreadCanceled)
 
         Dim TaskNUmber As Integer
         Dim TargetTask As List(Of SearchTask)
