@@ -591,7 +591,7 @@ Partial Public Class Form1
             x2 = NodeList(idx2).x
             y2 = NodeList(idx2).y
 
-            If Not (x1 = x2) AndAlso Not (y1 = y2) Then
+            If Not (x1 = x2 AndAlso y1 = y2) Then
                 d2 = dijkstra.DistPoints(x1, y1, x2, y2)
             Else
                 d2 = 0
