@@ -83,9 +83,9 @@ Public Module Ui
     End Sub
 
     ''' <summary>Calls one of the form's own event handlers or methods.</summary>
-    Public Function Handler(ByVal name As String, ParamArray args() As Object) As Object
-        Return GetType(Form1).GetMethod(name, Hidden).Invoke(App(), args)
-    End Function
+    Public Sub Handler(ByVal name As String, ParamArray args() As Object)
+        GetType(Form1).GetMethod(name, Hidden).Invoke(App(), args)
+    End Sub
 
     ''' <summary>A click on the map at p (map pixels): the cursor is put there, as the handlers read it.</summary>
     Public Sub ClickMap(ByVal p As Point)

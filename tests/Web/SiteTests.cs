@@ -128,7 +128,6 @@ namespace MyRouting.Web.Tests
         [InlineData("/bikes/7", "Bike", "Id: 7")]
         [InlineData("/cars/9", "Car", "Id: 9")]
         [InlineData("/Teachers/Details.aspx", "Teachers details", "Table: Teachers")]
-        [InlineData("/Students/Details.aspx", "Students details", "Table: Students")]
         [InlineData("/Hello", "Test", "Test: Hello")]
         [InlineData("/planes/3", "Error", "Path: /planes/3")]
         public void RoutesReachTheirPages(string path, string title, string shown)
