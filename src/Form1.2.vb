@@ -125,6 +125,7 @@ Partial Public Class Form1
         End While
 
         If TO1 = False Then
+            reader.Close()
             ConnectionClose()
             ZoomMax = 2
             VScrollBar2.Maximum = ZoomMax
@@ -142,8 +143,9 @@ Partial Public Class Form1
                 ConnectionClose()
             Else
 
+                ' An empty table gives one row whose MAX is NULL, which leaves tile_z at 0.
                 Do While reader.Read()
-                    tile_z = reader.GetInt32(0)
+                    If Not reader.IsDBNull(0) Then tile_z = reader.GetInt32(0)
                 Loop
 
                 ' ZoomMax can only grow here. A database with fewer levels never lowers an

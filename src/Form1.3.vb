@@ -79,8 +79,11 @@ Partial Public Class Form1
 
                 ' LocX and LocY are 1-based, so tile PanelStartX is drawn at x 0.
                 g.DrawImage(bmpT, (locx - PanelStartX) * 256, (locy - PanelStartY) * 256, bmpT.Width, bmpT.Height)
+                bmpT.Dispose()
 
             Loop
+            dr.Close()
+            cmd.Dispose()
 
         End If
 
@@ -94,7 +97,7 @@ Partial Public Class Form1
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
 
         ' The import buttons stay disabled while tiles are written. They are re-enabled when the
-        ' dialog is cancelled and when the import ends.
+        ' dialog is cancelled, when the file is no picture and when the import ends.
         Button2.Enabled = False
         Button11.Enabled = False
         Button12.Enabled = False
@@ -121,7 +124,16 @@ Partial Public Class Form1
             Exit Sub
         End If
 
-        Dim bmpBase As New Bitmap(filePath)
+        Dim bmpBase As Bitmap
+        Try
+            bmpBase = New Bitmap(filePath)
+        Catch ex As ArgumentException
+            Button2.Enabled = True
+            Button11.Enabled = True
+            Button12.Enabled = True
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
 
         Dim ZoomSave As Integer
         If bmpBase.Width > bmpBase.Height Then
@@ -328,6 +340,7 @@ Partial Public Class Form1
         Dim Kamisama As Graphics = Graphics.FromImage(Canvas)
         Kamisama.InterpolationMode = Quality
         Kamisama.DrawImage(Source, rect)
+        Kamisama.Dispose()
         Return Canvas
 
     End Function
@@ -475,7 +488,7 @@ Partial Public Class Form1
     End Sub
     Private Sub MoveNode()
 
-        If Node1_idx.Text = Nothing Then
+        If Node1_idx.Text = Nothing OrElse Not NodeIDList.Contains(CInt(Node1_id.Text)) Then
             MessageBox.Show("Select Node First")
             Exit Sub
         End If
@@ -498,10 +511,10 @@ Partial Public Class Form1
             End If
         Next
 
-        ' Node1_idx holds the list position recorded by Node1Select, not the id. Deleting an
-        ' earlier node after selecting shifts which node that position points at.
-        NodeList(Node1_idx.Text).x = abs_X
-        NodeList(Node1_idx.Text).y = abs_Y
+        ' The node is found by its id: a deletion after the selection shifts list positions, so
+        ' the position kept in Node1_idx may point at another node.
+        NodeList(NodeIDList.IndexOf(CInt(Node1_id.Text))).x = abs_X
+        NodeList(NodeIDList.IndexOf(CInt(Node1_id.Text))).y = abs_Y
 
     End Sub
     Private Sub NodeDelete()

@@ -64,9 +64,9 @@ Partial Public Class Form1
                 Else
                     myPen.Width = 2
                 End If
-                ' type must have at least two characters. A code other than those listed keeps
-                ' whatever colour the pen and brush held last.
-                Select Case N.type.Substring(0, 2)
+                ' The first two characters of type pick the colour. A code other than those listed
+                ' keeps whatever colour the pen and brush held last.
+                Select Case Strings.Left(N.type, 2)
                     Case "01"
                         myPen.Color = Color.Purple
                         myBrush.Color = Color.Purple
@@ -95,6 +95,7 @@ Partial Public Class Form1
 
                 If (CstOn.Checked) Then
                     myBrush.Color = Color.Crimson
+                    font.Dispose()
                     font = New Font("ＭＳ Ｐゴシック", 12, FontStyle.Bold)
                     b.DrawString(N.cost1, font, myBrush, c.X - 5, c.Y - 5)
                 End If
@@ -116,7 +117,7 @@ Partial Public Class Form1
                 If NodeIdSelected = N.id Then EllRange = 10 Else EllRange = 6
                 EllRange2 = Math.Ceiling(EllRange / 2)
 
-                Select Case N.type.Substring(0, 2)
+                Select Case Strings.Left(N.type, 2)
                     Case "01"
                         myBrush.Color = Color.Purple
                     Case "02"
@@ -129,6 +130,7 @@ Partial Public Class Form1
 
                 b.FillEllipse(myBrush, X - EllRange2, Y - EllRange2, EllRange, EllRange)
                 If TxtOn.Checked Then
+                    font.Dispose()
                     font = New Font("MS UI Gothic", 9)
                     b.DrawString(N.txt1, font, myBrush, X + 5, Y - 5)
                 End If
@@ -138,11 +140,12 @@ Partial Public Class Form1
         b.Dispose()
         myPen.Dispose()
         font.Dispose()
+        myBrush.Dispose()
         PictureBox1.Image = myTexture
 
         ' The route and endpoints are painted onto PictureBox1.Image, so they must come after the
-        ' image is assigned above.
-        If SearchResult = True Then
+        ' image is assigned above. They are left out once a deletion or a load has removed either end.
+        If SearchResult = True AndAlso NodeIDList.Contains(m_start) AndAlso NodeIDList.Contains(m_goal) Then
             DrawCalcLine()
             Draw2Points()
         End If
@@ -160,12 +163,12 @@ Partial Public Class Form1
         Dim m_goalTmp As Integer
 
         For Each N As Node In NodeList
-            NX = N.x
-            NY = N.y
-            m_goalTmp = NodeList.IndexOf(N)
-            ' Compares squared distance with 100, so a node within 10 pixels counts. Raw map
-            ' coordinates are used with no zoom or pan. The first match in list order wins, and
-            ' m_goal gets a NodeList index. If nothing is close, m_goal is unchanged.
+            NX = Math.Ceiling((N.x / (2 ^ (ZoomMax - ZoomCurrent))) - ((PanelStartX - 1)) * 256)
+            NY = Math.Ceiling((N.y / (2 ^ (ZoomMax - ZoomCurrent))) - ((PanelStartY - 1)) * 256)
+            m_goalTmp = N.id
+            ' Compares squared distance with 100, so a node within 10 pixels counts. The node is
+            ' placed on screen as DrawAll draws it, at the current zoom and pan. The first match in
+            ' list order wins, and m_goal gets its id. If nothing is close, m_goal is unchanged.
             If ((NX - MP_X) * (NX - MP_X) + (NY - MP_Y) * (NY - MP_Y)) <= Dif Then
                 m_goal = m_goalTmp
                 Return
@@ -176,7 +179,7 @@ Partial Public Class Form1
 
     Private Sub Draw2Points()
 
-        Dim bmp As Bitmap = New Bitmap(PictureBox1.Width, PictureBox1.Height)
+        Dim bmp As Bitmap
         bmp = PictureBox1.Image
         ' Draws onto the image DrawAll just assigned. PictureBox1.Image must not be Nothing, which
         ' holds only after DrawAll ran with DrawOn checked.
@@ -206,13 +209,14 @@ Partial Public Class Form1
         End If
 
         g.Dispose()
+        myBrush.Dispose()
         PictureBox1.Image = bmp
 
     End Sub
 
     Private Sub DrawCalcLine()
 
-        Dim bmp As Bitmap = New Bitmap(PictureBox1.Width, PictureBox1.Height)
+        Dim bmp As Bitmap
         bmp = PictureBox1.Image
         Dim g As Graphics = Graphics.FromImage(bmp)
         Dim myPen As Pen
@@ -252,6 +256,7 @@ Partial Public Class Form1
         End While
 
         g.Dispose()
+        myPen.Dispose()
         PictureBox1.Image = bmp
 
     End Sub
@@ -274,65 +279,70 @@ Partial Public Class Form1
         fs = New System.IO.StreamReader(NodeFileName, System.Text.Encoding.GetEncoding("shift_jis"))
         fsC = New System.IO.StreamReader(ConnectFileName, System.Text.Encoding.GetEncoding("shift_jis"))
 
-        Me.NodeIdMax = 0
-        Me.NodePairIdMax = 0
-        Dim TmpZoom As Integer
+        ' The readers are closed in Finally, so a malformed line does not leave the files open.
+        Try
+            Me.NodeIdMax = 0
+            Me.NodePairIdMax = 0
+            Dim TmpZoom As Integer
 
-        NodeList.Clear()
-        ' Node line layout: id,x,y,type,txt1,txt2,txt3,zoom. Quotes around the text fields are
-        ' trimmed. The first blank line ends reading, and any lines after it are ignored.
-        While fs.Peek() >= 0
-            Dim rline As String = fs.ReadLine()
-            If rline = "" Then
-                Exit While
-            Else
-                Dim result() As String = Split(rline, ",")
-                Dim newnode As New Node
-                If Integer.Parse(result(0)) > Me.NodeIdMax Then
-                    Me.NodeIdMax = Integer.Parse(result(0))
+            NodeList.Clear()
+            ' Node line layout: id,x,y,type,txt1,txt2,txt3,zoom. A text field in quotes may hold
+            ' commas, and quotes around the text fields are trimmed. The first blank line ends
+            ' reading, and any lines after it are ignored.
+            While fs.Peek() >= 0
+                Dim rline As String = fs.ReadLine()
+                If rline = "" Then
+                    Exit While
+                Else
+                    Dim result() As String = CsvFields(rline)
+                    Dim newnode As New Node
+                    If Integer.Parse(result(0)) > Me.NodeIdMax Then
+                        Me.NodeIdMax = Integer.Parse(result(0))
+                    End If
+                    newnode.id = Integer.Parse(result(0))
+                    newnode.x = Integer.Parse(result(1))
+                    newnode.y = Integer.Parse(result(2))
+                    newnode.type = result(3).Trim(Chr(34))
+                    newnode.txt1 = result(4).Trim(Chr(34))
+                    newnode.txt2 = result(5).Trim(Chr(34))
+                    newnode.txt3 = result(6).Trim(Chr(34))
+                    Me.NodeList.Add(newnode)
+                    TmpZoom = Integer.Parse(result(7))
+                    ' ZoomMax only grows. It is not reset here, so a reload keeps a larger value from
+                    ' an earlier file.
+                    If TmpZoom > ZoomMax Then ZoomMax = TmpZoom
                 End If
-                newnode.id = Integer.Parse(result(0))
-                newnode.x = Integer.Parse(result(1))
-                newnode.y = Integer.Parse(result(2))
-                newnode.type = result(3).Trim(Chr(34))
-                newnode.txt1 = result(4).Trim(Chr(34))
-                newnode.txt2 = result(5).Trim(Chr(34))
-                newnode.txt3 = result(6).Trim(Chr(34))
-                Me.NodeList.Add(newnode)
-                TmpZoom = Integer.Parse(result(7))
-                ' ZoomMax only grows. It is not reset here, so a reload keeps a larger value from
-                ' an earlier file.
-                If TmpZoom > ZoomMax Then ZoomMax = TmpZoom
-            End If
-        End While
+            End While
 
-        VScrollBar2.Maximum = 1
-        VScrollBar2.Maximum = ZoomMax
+            VScrollBar2.Maximum = 1
+            VScrollBar2.Maximum = ZoomMax
 
-        NodeConnectList.Clear()
-        ' Link line layout: id,n1,n2,type,cost1,cost2, where n1 and n2 are node ids.
-        While fsC.Peek() >= 0
-            Dim rline As String = fsC.ReadLine()
-            If rline = "" Then
-                Exit While
-            Else
-                Dim result() As String = Split(rline, ",")
-                Dim newnode As New NodePair
-                If Integer.Parse(result(0)) > Me.NodePairIdMax Then
-                    Me.NodePairIdMax = Integer.Parse(result(0))
+            NodeConnectList.Clear()
+            ' Link line layout: id,n1,n2,type,cost1,cost2, where n1 and n2 are node ids.
+            While fsC.Peek() >= 0
+                Dim rline As String = fsC.ReadLine()
+                If rline = "" Then
+                    Exit While
+                Else
+                    Dim result() As String = CsvFields(rline)
+                    Dim newnode As New NodePair
+                    If Integer.Parse(result(0)) > Me.NodePairIdMax Then
+                        Me.NodePairIdMax = Integer.Parse(result(0))
+                    End If
+                    newnode.id = Integer.Parse(result(0))
+                    newnode.n1 = Integer.Parse(result(1))
+                    newnode.n2 = Integer.Parse(result(2))
+                    newnode.type = result(3).Trim(Chr(34))
+                    newnode.cost1 = Integer.Parse(result(4))
+                    newnode.cost2 = Integer.Parse(result(5))
+                    Me.NodeConnectList.Add(newnode)
                 End If
-                newnode.id = Integer.Parse(result(0))
-                newnode.n1 = Integer.Parse(result(1))
-                newnode.n2 = Integer.Parse(result(2))
-                newnode.type = result(3).Trim(Chr(34))
-                newnode.cost1 = Integer.Parse(result(4))
-                newnode.cost2 = Integer.Parse(result(5))
-                Me.NodeConnectList.Add(newnode)
-            End If
-        End While
+            End While
 
-        If fs IsNot Nothing Then fs.Close()
-        If fsC IsNot Nothing Then fsC.Close()
+        Finally
+            If fs IsNot Nothing Then fs.Close()
+            If fsC IsNot Nothing Then fsC.Close()
+        End Try
 
     End Sub
 
@@ -342,22 +352,36 @@ Partial Public Class Form1
         fs = New System.IO.StreamWriter("NodeData.txt", False, System.Text.Encoding.GetEncoding("shift_jis"))
         fsC = New System.IO.StreamWriter("ConnectData.txt", False, System.Text.Encoding.GetEncoding("shift_jis"))
         For Each newnode As Node In Me.NodeList
-            ' Every node line is written with the current ZoomMax, not the zoom value each line
-            ' was read with. The trailing empty element ends each line with a comma, which loading
-            ' ignores. Quotes are not written back, so a text containing a comma splits into extra
-            ' fields when reloaded.
-            Dim strWriteData() As String = {newnode.id, newnode.x, newnode.y, newnode.type, newnode.txt1, newnode.txt2, newnode.txt3, ZoomMax, ""}
+            ' Every node line is written with the current ZoomMax, the scale of all coordinates. The
+            ' trailing empty element ends each line with a comma, which loading ignores. The texts
+            ' are written in quotes, so a text containing a comma stays one field when reloaded.
+            Dim strWriteData() As String = {newnode.id, newnode.x, newnode.y, CsvText(newnode.type), CsvText(newnode.txt1), CsvText(newnode.txt2), CsvText(newnode.txt3), ZoomMax, ""}
             Dim strLine As String = String.Join(",", strWriteData)
             fs.WriteLine(strLine)
         Next
         fs.Close()
         For Each newnodePair As NodePair In Me.NodeConnectList
-            Dim strWriteData() As String = {newnodePair.id, newnodePair.n1, newnodePair.n2, newnodePair.type, newnodePair.cost1, newnodePair.cost2, ""}
+            Dim strWriteData() As String = {newnodePair.id, newnodePair.n1, newnodePair.n2, CsvText(newnodePair.type), newnodePair.cost1, newnodePair.cost2, ""}
             Dim strLine As String = String.Join(",", strWriteData)
             fsC.WriteLine(strLine)
         Next
         fsC.Close()
     End Sub
+
+    ' A text field in quotes, with its own quotes doubled.
+    Private Shared Function CsvText(ByVal s As String) As String
+        Return Chr(34) & Replace(s, Chr(34), Chr(34) & Chr(34)) & Chr(34)
+    End Function
+
+    ' The fields of one line, split at commas outside quotes.
+    Private Shared Function CsvFields(ByVal line As String) As String()
+        Using parser As New FileIO.TextFieldParser(New System.IO.StringReader(line))
+            parser.SetDelimiters(",")
+            parser.HasFieldsEnclosedInQuotes = True
+            parser.TrimWhiteSpace = False
+            Return parser.ReadFields()
+        End Using
+    End Function
 
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
@@ -395,15 +419,15 @@ Partial Public Class Form1
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
 
-        If Node1_idx.Text = Nothing Then
+        If Node1_idx.Text = Nothing OrElse Not NodeIDList.Contains(CInt(Node1_id.Text)) Then
             MessageBox.Show("Select Node First")
             Exit Sub
         End If
-        ' Node1_idx holds a NodeList index, not a node id.
-        NodeList(CInt(Node1_idx.Text)).type = Node1_type.Text
-        NodeList(CInt(Node1_idx.Text)).txt1 = Node1_Txt1.Text
-        NodeList(CInt(Node1_idx.Text)).txt2 = Node1_Txt2.Text
-        NodeList(CInt(Node1_idx.Text)).txt3 = Node1_Txt3.Text
+        ' The node is found by its id, as in MoveNode, because a deletion shifts list positions.
+        NodeList(NodeIDList.IndexOf(CInt(Node1_id.Text))).type = Node1_type.Text
+        NodeList(NodeIDList.IndexOf(CInt(Node1_id.Text))).txt1 = Node1_Txt1.Text
+        NodeList(NodeIDList.IndexOf(CInt(Node1_id.Text))).txt2 = Node1_Txt2.Text
+        NodeList(NodeIDList.IndexOf(CInt(Node1_id.Text))).txt3 = Node1_Txt3.Text
 
         DrawAll()
 
@@ -442,7 +466,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        If SR_Node1_idx.Text = "" OrElse SR_Node2_idx.Text = "" Then
+        If SR_Node1_idx.Text = "" OrElse SR_Node2_idx.Text = "" OrElse
+            Not NodeIDList.Contains(CInt(SR_Node1_id.Text)) OrElse Not NodeIDList.Contains(CInt(SR_Node2_id.Text)) Then
             MessageBox.Show("Select Node")
             Exit Sub
         End If
@@ -575,21 +600,25 @@ Partial Public Class Form1
         cParser.TextFieldType = FileIO.FieldType.Delimited
         cParser.SetDelimiters(",")
 
-        Dim cRow() As String
-        DataGridView1.Rows.Clear()
-        cRow = cParser.ReadFields()
-        ' The first CSV row must be the header StartId,GoalId. Later rows are added to the grid
-        ' without checks.
-        If cRow(0) <> "StartId" OrElse cRow(1) <> "GoalId" Then
-            cParser.Close()
-            MessageBox.Show("bad data")
-            Exit Sub
-        End If
-        Do While Not cParser.EndOfData = True
+        ' Closed in Finally, so an empty or malformed file is not left open.
+        Try
+            Dim cRow() As String
+            DataGridView1.Rows.Clear()
             cRow = cParser.ReadFields()
-            DataGridView1.Rows.Add(cRow)
-        Loop
-        cParser.Close()
+            ' The first CSV row must be the header StartId,GoalId. Later rows are added to the grid
+            ' without checks.
+            If cRow(0) <> "StartId" OrElse cRow(1) <> "GoalId" Then
+                cParser.Close()
+                MessageBox.Show("bad data")
+                Exit Sub
+            End If
+            Do While Not cParser.EndOfData = True
+                cRow = cParser.ReadFields()
+                DataGridView1.Rows.Add(cRow)
+            Loop
+        Finally
+            cParser.Close()
+        End Try
         MessageBox.Show(DataGridView1.RowCount & " lines were loaded")
 
     End Sub

@@ -150,9 +150,9 @@ Partial Public Class Form1
                     End If
 
                     If (i = .Columns.Count - 1) Then
-                        ss1 = ss1 & p_kakku & .Columns(i).HeaderText & p_kakku
+                        ss1 = ss1 & p_kakku & s1 & p_kakku
                     Else
-                        ss1 = ss1 & p_kakku & .Columns(i).HeaderText & p_comma
+                        ss1 = ss1 & p_kakku & s1 & p_comma
                     End If
                 Next
                 p_sw.WriteLine(ss1)
@@ -261,14 +261,14 @@ Partial Public Class Form1
         Dim buf, buf1 As String
         ' fileの全部を一つの文字列に読み込む
         Dim file As New System.IO.StreamReader(filepath, System.Text.Encoding.GetEncoding("shift_jis"))
-        ' The first pass copies the file verbatim into the editor. The second pass below parses it
-        ' line by line.
+        ' The first pass copies the file verbatim into the editor. The second pass below parses that
+        ' text line by line, so no file stays open if a line does not parse.
         buf = file.ReadToEnd()
         SettingText.Text = buf
         file.Close()
 
         ' fileをコンボボックスに読み込む
-        Dim file1 As New System.IO.StreamReader(filepath, System.Text.Encoding.GetEncoding("shift_jis"))
+        Dim file1 As New System.IO.StringReader(buf)
         ' Cleared first so that a reload does not add duplicate entries.
         Node1_type.Items.Clear()
         Nc_type.Items.Clear()

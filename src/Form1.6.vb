@@ -282,7 +282,7 @@ Partial Public Class Form1
         Loop
 
         Dim taskRslt As SearchTask
-        taskRslt = TaskList1(TaskListIdx)
+        taskRslt = {TaskList1, TaskList2, TaskList3, TaskList4, TaskList5}(TaskList - 1)(TaskListIdx)
         taskRslt.StartId = start0
         taskRslt.Goalid = goal0
 

@@ -16,9 +16,8 @@ Module dijkstra
         Dim BK As String = ""
 
         For Each bb In Form1.NodeConnectList
-            ' Only the first two characters pick the speed; a type shorter than two characters
-            ' throws.
-            BK = bb.type.Substring(0, 2)
+            ' Only the first two characters pick the speed; a shorter type gets speed 1.
+            BK = Strings.Left(bb.type, 2)
             If (BK = "01") Then
                 ' Integer.Parse throws on empty or non-numeric text.
                 speed = Integer.Parse(Form1.Speed01.Text)
@@ -41,8 +40,8 @@ Module dijkstra
                     bb.cost = CInt((Math.Ceiling(bb.cost2 * 1000 / speed)))
                 End If
             Else
-                ' A zero or negative speed makes the link free instead of dividing by it.
-                bb.cost = 0
+                ' A zero or negative speed keeps the link at 999000 instead of dividing by it.
+                bb.cost = 999000
             End If
         Next
 

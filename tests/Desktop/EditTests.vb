@@ -42,7 +42,26 @@ Public Class EditTests
                 ClickMap(New Point(150, 250))
                 Assert.Equal({1, 2, 3, 4, 5}, f.NodeIDList.ToArray())
                 Assert.Equal(4, f.NodeConnectList.Count)
+
+                ' Node 3 stays selected while node 1, before it in the list, is deleted; a type
+                ' of one character is drawn too.
+                f.SelectNode1.Checked = True
+                ClickMap(New Point(300, 150))
+                f.DeleteNode.Checked = True
+                ClickMap(New Point(100, 100))
+                f.Node1_type.Text = "1"
+                f.Button5.PerformClick()
+                f.NodeMove.Checked = True
+                ClickMap(New Point(320, 200))
+                Assert.Equal({"2:220:180:02 Station", "3:320:200:1", "4:400:100:03 Facility"},
+                             f.NodeList.Take(3).Select(Function(nd) nd.id & ":" & nd.x & ":" & nd.y & ":" & nd.type).ToArray())
+                f.DeleteNode.Checked = True
+                ClickMap(New Point(320, 200))
             End Sub)
+        Assert.Equal({"Select Node First"}, Run(Sub()
+                                                    f.NodeMove.Checked = True
+                                                    ClickMap(New Point(350, 250))
+                                                End Sub))
         said = Run(Sub()
                        f.Node1_idx.Text = ""
                        f.Button5.PerformClick()
@@ -75,6 +94,9 @@ Public Class EditTests
                 f.Nc_cost2.Text = "12"
                 f.Button9.PerformClick()
                 Assert.Equal("1:1-2:02 Local road:123:12", LinkList()(0))
+                f.Nc_type.Text = ""
+                f.Button9.PerformClick()
+                Assert.Equal("1:1-2::123:12", LinkList()(0))
 
                 f.DeleteNPair.Checked = True
                 ClickMap(New Point(350, 128))   ' near link 3-4
@@ -96,6 +118,7 @@ Public Class EditTests
         Dim nodesBefore As String() = Nothing
         Run(Sub()
                 f.AddNode.Checked = True
+                f.Node1_Txt1.Text = "Hotel, Main St."
                 ClickMap(New Point(250, 350))
                 nodesBefore = f.NodeList.Select(Function(n) n.id & "," & n.x & "," & n.y & "," & n.type & "," & n.txt1 & "," & n.txt2 & "," & n.txt3).ToArray()
             End Sub)

@@ -26,11 +26,21 @@ Public Class MapTests
             g.Clear(Color.Red)
             bmp.Save(picture, Imaging.ImageFormat.Png)
         End Using
+        Dim small As String = IO.Path.Combine(IO.Path.GetTempPath(), "map200x200.png")
+        Using bmp As New Bitmap(200, 200)
+            bmp.Save(small, Imaging.ImageFormat.Png)
+        End Using
         SetZoomMax(1)
+        ' A picture of 256 px or less leaves the tile table empty; a file that is no picture is refused.
         Dim said = Run(Sub()
                            f.TabControl1.SelectedTab = f.TabPage6
                            f.Button2.PerformClick()
-                       End Sub, picture)
+                       End Sub, small)
+        Assert.Equal({"done"}, said)
+        Assert.Empty(Levels())
+        Assert.Single(Run(Sub() f.Button2.PerformClick(), TempFile("notes.txt", "no picture")))
+        Run(Sub() Assert.True(f.Button2.Enabled AndAlso f.Button11.Enabled AndAlso f.Button12.Enabled))
+        said = Run(Sub() f.Button2.PerformClick(), picture)
         Assert.Equal({"done"}, said)
         ' 700 px needs two levels: 350x250 (2x1 tiles) and 700x500 (3x2 tiles).
         Assert.Equal({1, 1, 2, 2, 2, 2, 2, 2}, Levels())

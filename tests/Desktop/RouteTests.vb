@@ -71,6 +71,14 @@ Public Class RouteTests
         For Each logic In {"A", "B"}
             Assert.Equal({"-0.001", "-1", "-1"}, Search(logic, False))
         Next
+        ' The goal is deleted after the search: the map still redraws and a new search asks for nodes.
+        Assert.Equal({"Select Node"}, Run(Sub()
+                                              f.TabControl1.SelectedTab = f.TabPage1
+                                              f.DeleteNode.Checked = True
+                                              ClickMap(New Point(400, 100))
+                                              f.TabControl1.SelectedTab = f.TabPage2
+                                              f.Button1.PerformClick()
+                                          End Sub))
     End Sub
 
     <Fact>
@@ -86,9 +94,13 @@ Public Class RouteTests
                 f.Speed01.Text = "40"
                 dijkstra.Dijkstra_SetAllCost()
                 Assert.Equal({250, 250, 250, 250}, f.NodeConnectList.Select(Function(l) l.cost).ToArray())
+                ' A speed of 0 leaves the road at the top cost; a type of one character has speed 1.
                 f.Speed03.Text = "0"
                 dijkstra.Dijkstra_SetAllCost()
-                Assert.Equal(0, f.NodeConnectList(3).cost)
+                Assert.Equal(999000, f.NodeConnectList(3).cost)
+                f.NodeConnectList(3).type = "3"
+                dijkstra.Dijkstra_SetAllCost()
+                Assert.Equal(5000, f.NodeConnectList(3).cost)
             End Sub)
     End Sub
 End Class
