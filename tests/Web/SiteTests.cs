@@ -164,5 +164,46 @@ namespace MyRouting.Web.Tests
             Assert.Equal("The type of number should be doulbe!", bad.Value("TextBox1"));
             Assert.Equal("MyRouting", bad.Follow(http, "HyperLink1").Title);
         }
+
+        [Fact]
+        public void ConverterShowsAServiceFaultAndKeepsTheNumber()
+        {
+            var config = Path.Combine(site.Root, "stubs", "currency", "Web.config");
+            var rates = File.ReadAllText(config);
+            try
+            {
+                // A rate the service can't read makes it fail. It restarts on the change, and a
+                // call during the restart can hang, so the test waits for the restart first.
+                File.WriteAllText(config, rates.Replace("value=\"", "value=\"x"));
+                System.Threading.Thread.Sleep(2000);
+                foreach (var path in new[] { "/EntoRMB.asmx", "/RMBtoEn.asmx" })
+                {
+                    var failed = Convert(path, false);
+                    Assert.Equal("1234.5", failed.Value("TextBox1"));
+                    Assert.Contains("Server was unable to process request", failed.Html);
+                }
+            }
+            finally
+            {
+                File.WriteAllText(config, rates);
+                System.Threading.Thread.Sleep(2000);
+                Convert("/EntoRMB.asmx", true);
+                Convert("/RMBtoEn.asmx", true);
+            }
+        }
+
+        // Converts 1234.5 until the result box does (or does not) hold a number: the service takes
+        // a moment to reread its rates.
+        Page Convert(string path, bool number)
+        {
+            for (int i = 0; ; i++)
+            {
+                var page = Page.Get(http, path).PostBack(http, "TextBox1", "1234.5", "Convert", "Convert");
+                double result;
+                if (double.TryParse(page.Value("TextBox2"), NumberStyles.Float, CultureInfo.InvariantCulture, out result) == number || i == 40)
+                    return page;
+                System.Threading.Thread.Sleep(250);
+            }
+        }
     }
 }

@@ -17,13 +17,21 @@ namespace MyRouting.Pages.WebServices
         }
         protected void Convert_Click(object sender, EventArgs e)
         {
+            EntoRMBSoapClient client = null;
             try{
                 double money = double.Parse(TextBox1.Text);
-                EntoRMBSoapClient client = new EntoRMBSoapClient();
+                client = new EntoRMBSoapClient();
                 TextBox2.Text = client.getRMB(money).ToString();
-            }catch (System.Exception error)
+                client.Close();
+            }catch (System.FormatException error)
             {
                 TextBox1.Text = "The type of number should be doulbe!";
+                System.Console.WriteLine(error.Message);
+            }catch (System.Exception error)
+            {
+                // The service failed: the number stays in TextBox1 and the error shows as the result.
+                if (client != null) client.Abort();
+                TextBox2.Text = error.Message;
                 System.Console.WriteLine(error.Message);
             }
         }

@@ -17,13 +17,21 @@ namespace MyRouting.Pages.WebServices
         }
         protected void Convert_Click(object sender, EventArgs e)
         {
+            RMBtoEnSoapClient client = null;
             try{
                 double RMB=double.Parse(TextBox1.Text);
-                RMBtoEnSoapClient client = new RMBtoEnSoapClient();
+                client = new RMBtoEnSoapClient();
                 TextBox2.Text =client.getEn(RMB).ToString();
-            }catch (System.Exception error)
+                client.Close();
+            }catch (System.FormatException error)
             {
                 TextBox1.Text = "The type of number should be doulbe!";
+                System.Console.WriteLine(error.Message);
+            }catch (System.Exception error)
+            {
+                // The service failed: the number stays in TextBox1 and the error shows as the result.
+                if (client != null) client.Abort();
+                TextBox2.Text = error.Message;
                 System.Console.WriteLine(error.Message);
             }
         }
