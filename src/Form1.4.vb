@@ -144,7 +144,8 @@ Partial Public Class Form1
         PictureBox1.Image = myTexture
 
         ' The route and endpoints are painted onto PictureBox1.Image, so they must come after the
-        ' image is assigned above. They are left out once a deletion or a load has removed either end.
+        ' image is assigned above. They are left out once a deletion or a load has removed either
+        ' end.
         If SearchResult = True AndAlso NodeIDList.Contains(m_start) AndAlso NodeIDList.Contains(m_goal) Then
             DrawCalcLine()
             Draw2Points()
