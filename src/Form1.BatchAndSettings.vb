@@ -474,8 +474,8 @@ Partial Public Class Form1
         'スレッド起動
         Dim ThreadArray(MaxTaskNum - 1) As Thread
         For ThCnt = 0 To MaxTaskNum - 1
-            ThreadArray(ThCnt) = New Thread(AddressOf SerachRouteAll)
-            ' The name is the only way SerachRouteAll learns which list and flag belong to it.
+            ThreadArray(ThCnt) = New Thread(AddressOf SearchRouteAll)
+            ' The name is the only way SearchRouteAll learns which list and flag belong to it.
             ThreadArray(ThCnt).Name = CStr(ThCnt + 1)
             ' Background threads do not keep the process alive once the form closes.
             ThreadArray(ThCnt).IsBackground = True
@@ -490,17 +490,17 @@ Partial Public Class Form1
         canceled = True
     End Sub
 
-    Private Sub SerachRouteAll()
+    Private Sub SearchRouteAll()
         Dim setProgressValue As New SetProgressValueDelegate(AddressOf Me.SetProgressValue)
         Dim threadCompleted As New ThreadCompletedDelegate(AddressOf Me.ThreadCompleted)
         Dim threadCanceled As New ThreadCanceledDelegate(AddressOf Me.ThreadCanceled)
 
-        Dim TaskNUmber As Integer
+        Dim TaskNumber As Integer
         Dim TargetTask As List(Of SearchTask)
         ' Parses the number set as the thread's name in Button13_Click.
-        TaskNUmber = Integer.Parse(Thread.CurrentThread.Name)
+        TaskNumber = Integer.Parse(Thread.CurrentThread.Name)
         TargetTask = New List(Of SearchTask)
-        Select Case TaskNUmber
+        Select Case TaskNumber
             Case 1
                 For Each TaskInfo As SearchTask In TaskList1
                     TargetTask.Add(TaskInfo)
@@ -524,7 +524,7 @@ Partial Public Class Form1
             ' A thread without a list marks itself finished at once so that the all-done count can
             ' still be reached.
             Case Else
-                TaskEndFlg(TaskNUmber) = True
+                TaskEndFlg(TaskNumber) = True
                 Me.Invoke(threadCompleted)
                 Exit Sub
         End Select
@@ -533,19 +533,19 @@ Partial Public Class Form1
         For Each TaskInfo As SearchTask In TargetTask
             'キャンセルフラグが立っていれば，ループを抜ける
             If canceled Then
-                TaskEndFlg(TaskNUmber) = True
+                TaskEndFlg(TaskNumber) = True
                 Me.Invoke(threadCanceled)
                 Exit Sub
             End If
             ' TargetTask is copied in order, so an index into it is the same position in this
             ' thread's TaskList. RowNo differs per entry, so IndexOf finds this entry.
-            Dijkstra_SearchRoot_Multi_A(TaskNUmber, TargetTask.IndexOf(TaskInfo))
+            Dijkstra_SearchRoot_Multi_A(TaskNumber, TargetTask.IndexOf(TaskInfo))
             ' Invoke blocks this worker until the UI thread has updated the bar. The argument is
             ' not used.
             Invoke(setProgressValue, New Object() {1})
         Next
         '終了
-        TaskEndFlg(TaskNUmber) = True
+        TaskEndFlg(TaskNumber) = True
         ' The flag is set before the Invoke so that ThreadCompleted counts this thread as done.
         Me.Invoke(threadCompleted)
     End Sub

@@ -111,7 +111,7 @@ Partial Public Class Form1
     Private Sub BarSetZoom()
 
         Dim tile_z As Integer
-        Dim TO1 As Boolean = False
+        Dim bTable As Boolean = False
 
         ConnectionOpen()
         Dim cmd As SQLiteCommand = _conn.CreateCommand
@@ -121,10 +121,10 @@ Partial Public Class Form1
 
         Dim reader As SQLiteDataReader = cmd.ExecuteReader()
         While reader.Read()
-            TO1 = True
+            bTable = True
         End While
 
-        If TO1 = False Then
+        If bTable = False Then
             reader.Close()
             ConnectionClose()
             ZoomMax = 2
