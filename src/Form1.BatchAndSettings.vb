@@ -126,10 +126,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub CsvFileSave(ByVal SaveFileName As String)
-        Dim p_SaveFileName As String = SaveFileName
 
         ' Overwrites the file and writes it as Shift_JIS.
-        Using p_sw As New StreamWriter(p_SaveFileName, False, System.Text.Encoding.GetEncoding("SHIFT_JIS"))
+        Using p_sw As New StreamWriter(SaveFileName, False, System.Text.Encoding.GetEncoding("SHIFT_JIS"))
             Dim i, j As Integer
             Dim ss1 As String
             Dim p_kakku As String = """"

@@ -9,10 +9,6 @@ Partial Public Class Form1
 
         Dim X As Integer
         Dim Y As Integer
-        Dim X1 As Integer = 0
-        Dim Y1 As Integer = 0
-        Dim R As Integer = 0
-        Dim M As Integer = 0
         Dim n1 As Integer
         Dim n2 As Integer
         Dim myPen As Pen
@@ -161,17 +157,15 @@ Partial Public Class Form1
         Dim MP_Y As Integer = p.Y
         Dim NX As Integer
         Dim NY As Integer
-        Dim m_goalTmp As Integer
 
         For Each N As Node In NodeList
             NX = Math.Ceiling((N.x / (2 ^ (ZoomMax - ZoomCurrent))) - ((PanelStartX - 1)) * 256)
             NY = Math.Ceiling((N.y / (2 ^ (ZoomMax - ZoomCurrent))) - ((PanelStartY - 1)) * 256)
-            m_goalTmp = N.id
             ' Compares squared distance with 100, so a node within 10 pixels counts. The node is
             ' placed on screen as DrawAll draws it, at the current zoom and pan. The first match in
             ' list order wins, and m_goal gets its id. If nothing is close, m_goal is unchanged.
             If ((NX - MP_X) * (NX - MP_X) + (NY - MP_Y) * (NY - MP_Y)) <= Dif Then
-                m_goal = m_goalTmp
+                m_goal = N.id
                 Return
             End If
         Next
@@ -191,8 +185,8 @@ Partial Public Class Form1
         Dim n1 As Integer
         Dim n2 As Integer
         ' m_start and m_goal are node ids here, mapped to list positions through NodeIDList.
-        n1 = NodeIDList.IndexOf(CInt(m_start))
-        n2 = NodeIDList.IndexOf(CInt(m_goal))
+        n1 = NodeIDList.IndexOf(m_start)
+        n2 = NodeIDList.IndexOf(m_goal)
 
         Dim a As Point = New Point(0, 0)
         Dim b As Point = New Point(0, 0)
@@ -225,7 +219,7 @@ Partial Public Class Form1
         Dim n2 As Integer
         Dim n3 As Integer
         Dim j As Integer
-        n1 = NodeList(NodeIDList.IndexOf(CInt(m_start))).toGoal
+        n1 = NodeList(NodeIDList.IndexOf(m_start)).toGoal
         n2 = m_start
 
         myPen = New System.Drawing.Pen(System.Drawing.Color.Red, 4)
@@ -237,8 +231,8 @@ Partial Public Class Form1
         ' less, or names an id not in NodeIDList. It has no step limit.
         While n1 > 0
             If NodeIDList.Contains(n2) AndAlso NodeIDList.Contains(n1) Then
-                n3 = NodeIDList.IndexOf(CInt(n2))
-                j = NodeIDList.IndexOf(CInt(n1))
+                n3 = NodeIDList.IndexOf(n2)
+                j = NodeIDList.IndexOf(n1)
                 a.X = Math.Ceiling((NodeList(n3).x / (2 ^ (ZoomMax - ZoomCurrent))) - (((PanelStartX - 1)) * 256))
                 a.Y = Math.Ceiling((NodeList(n3).y / (2 ^ (ZoomMax - ZoomCurrent))) - (((PanelStartY - 1)) * 256))
                 b.X = Math.Ceiling((NodeList(j).x / (2 ^ (ZoomMax - ZoomCurrent))) - (((PanelStartX - 1)) * 256))
@@ -250,7 +244,7 @@ Partial Public Class Form1
 
             n2 = n1
             If NodeIDList.Contains(n1) Then
-                n1 = NodeList(NodeIDList.IndexOf(CInt(n1))).toGoal
+                n1 = NodeList(NodeIDList.IndexOf(n1)).toGoal
             Else
                 n1 = 0
             End If
@@ -503,10 +497,8 @@ Partial Public Class Form1
 
     Private Sub SearchWord_KeyPress(sender As Object, e As KeyPressEventArgs) Handles SearchWord.KeyPress
 
-        Dim SearchChar As String
         If e.KeyChar = Chr(13) Then
-            SearchChar = SearchWord.Text
-            Call WordSearch(SearchChar)
+            Call WordSearch(SearchWord.Text)
         End If
 
     End Sub
@@ -518,8 +510,7 @@ Partial Public Class Form1
         DataGridView2.Rows.Clear()
 
         ' Full-width spaces are turned into ASCII spaces so both can separate terms.
-        Dim SearchWordTmp As String = SearchChar.Replace("　", " ")
-        SearchSplit = Split(SearchWordTmp, " ")
+        SearchSplit = Split(SearchChar.Replace("　", " "), " ")
 
         Dim SearchFlg As Integer = 0
         Dim SearchWord As String

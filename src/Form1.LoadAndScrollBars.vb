@@ -33,8 +33,7 @@ Partial Public Class Form1
 
 
 
-        Dim img As System.Drawing.Image = System.Drawing.Image.FromFile("legend.jpg")
-        PictureBox2.Image = img
+        PictureBox2.Image = System.Drawing.Image.FromFile("legend.jpg")
 
         Node1_Txt1.Text = "(e)"
         Node1_Txt3.Text = "(e)"

@@ -557,7 +557,6 @@ Partial Public Class Form1
     End Sub
     Private Sub NPairAdd()
         Dim np As New NodePair
-        Dim idx As Integer
         Dim p As Point = PictureBox1.PointToClient(Cursor.Position)
         real_X = ((PanelStartX - 1) * 256) + p.X
         real_Y = ((PanelStartY - 1) * 256) + p.Y
@@ -594,10 +593,9 @@ Partial Public Class Form1
 
                     If ndxchk = False Then
                         NodePairIdMax = NodePairIdMax + 1
-                        idx = dr.id
                         np.id = NodePairIdMax
                         np.n1 = NPairId1
-                        np.n2 = idx
+                        np.n2 = dr.id
                         np.type = Nc_type.Text
                         np.cost1 = Nc_cost1.Text
                         np.cost2 = Nc_cost2.Text

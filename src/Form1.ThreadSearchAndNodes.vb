@@ -472,7 +472,6 @@ Partial Public Class Form1
 
             abs_X = Math.Pow(2, (ZoomMax - ZoomCurrent)) * real_X
             abs_Y = Math.Pow(2, (ZoomMax - ZoomCurrent)) * real_Y
-            Dim minus As Integer
 
             ZoomCurrent = ZoomCurrent - 1
             VScrollBar2.Value = ZoomCurrent
@@ -481,10 +480,8 @@ Partial Public Class Form1
             real_X = Math.Ceiling(abs_X / Math.Pow(2, (ZoomMax - ZoomCurrent)))
             real_Y = Math.Ceiling(abs_Y / Math.Pow(2, (ZoomMax - ZoomCurrent)))
 
-            minus = Math.Ceiling(real_X / 256) - 1
-            PanelStartX = minus
-            minus = Math.Ceiling(real_Y / 256) - 1
-            PanelStartY = minus
+            PanelStartX = Math.Ceiling(real_X / 256) - 1
+            PanelStartY = Math.Ceiling(real_Y / 256) - 1
 
             If PanelStartX > HScrollBar1.Maximum - 2 Then PanelStartX = HScrollBar1.Maximum - 2
             If PanelStartX < 1 Then PanelStartX = 1
@@ -529,7 +526,6 @@ Partial Public Class Form1
         ' ZoomCurrent 16, PanelStartX 5 and cp.X 100 give real_X 1124 and abs_X 4496.
         abs_X = Math.Pow(2, (ZoomMax - ZoomCurrent)) * real_X
         abs_Y = Math.Pow(2, (ZoomMax - ZoomCurrent)) * real_Y
-        Dim minus As Integer
 
         ZoomCurrent = ZoomCurrent + 1
         VScrollBar2.Value = ZoomCurrent
@@ -541,10 +537,8 @@ Partial Public Class Form1
 
         ' Starting one tile before the tile that holds the point puts that tile in the middle
         ' column. 2248 / 256 = 8.78, ceiling 9, so PanelStartX is 8.
-        minus = Math.Ceiling(real_X / 256) - 1
-        PanelStartX = minus
-        minus = Math.Ceiling(real_Y / 256) - 1
-        PanelStartY = minus
+        PanelStartX = Math.Ceiling(real_X / 256) - 1
+        PanelStartY = Math.Ceiling(real_Y / 256) - 1
 
         ' Clamps so that tiles PanelStartX to PanelStartX+2 lie between 1 and the scrollbar
         ' Maximum. This runs before the values are given to the scrollbars.
@@ -849,8 +843,7 @@ Partial Public Class Form1
         ''' so the copy shares nothing that can change.
         ''' </summary>
         Public Function Clone() As NodePair
-            Dim copied As NodePair = DirectCast(MemberwiseClone(), NodePair)
-            Return copied
+            Return DirectCast(MemberwiseClone(), NodePair)
         End Function
 
     End Class
