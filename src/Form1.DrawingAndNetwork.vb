@@ -297,10 +297,10 @@ Partial Public Class Form1
                     newnode.id = Integer.Parse(result(0))
                     newnode.x = Integer.Parse(result(1))
                     newnode.y = Integer.Parse(result(2))
-                    newnode.type = result(3).Trim(Chr(34))
-                    newnode.txt1 = result(4).Trim(Chr(34))
-                    newnode.txt2 = result(5).Trim(Chr(34))
-                    newnode.txt3 = result(6).Trim(Chr(34))
+                    newnode.type = result(3).Trim(ControlChars.Quote)
+                    newnode.txt1 = result(4).Trim(ControlChars.Quote)
+                    newnode.txt2 = result(5).Trim(ControlChars.Quote)
+                    newnode.txt3 = result(6).Trim(ControlChars.Quote)
                     Me.NodeList.Add(newnode)
                     TmpZoom = Integer.Parse(result(7))
                     ' ZoomMax only grows. It is not reset here, so a reload keeps a larger value from
@@ -327,7 +327,7 @@ Partial Public Class Form1
                     newnode.id = Integer.Parse(result(0))
                     newnode.n1 = Integer.Parse(result(1))
                     newnode.n2 = Integer.Parse(result(2))
-                    newnode.type = result(3).Trim(Chr(34))
+                    newnode.type = result(3).Trim(ControlChars.Quote)
                     newnode.cost1 = Integer.Parse(result(4))
                     newnode.cost2 = Integer.Parse(result(5))
                     Me.NodeConnectList.Add(newnode)
@@ -365,7 +365,7 @@ Partial Public Class Form1
 
     ' A text field in quotes, with its own quotes doubled.
     Private Shared Function CsvText(ByVal s As String) As String
-        Return Chr(34) & Replace(s, Chr(34), Chr(34) & Chr(34)) & Chr(34)
+        Return ControlChars.Quote & Replace(s, ControlChars.Quote, ControlChars.Quote & ControlChars.Quote) & ControlChars.Quote
     End Function
 
     ' The fields of one line, split at commas outside quotes.
@@ -497,7 +497,7 @@ Partial Public Class Form1
 
     Private Sub SearchWord_KeyPress(sender As Object, e As KeyPressEventArgs) Handles SearchWord.KeyPress
 
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             Call WordSearch(SearchWord.Text)
         End If
 
