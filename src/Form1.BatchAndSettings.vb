@@ -126,7 +126,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub CsvFileSave(ByVal SaveFileName As String)
-
         ' Overwrites the file and writes it as Shift_JIS.
         Using p_sw As New StreamWriter(SaveFileName, False, System.Text.Encoding.GetEncoding("SHIFT_JIS"))
             Dim i, j As Integer
